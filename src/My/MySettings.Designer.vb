@@ -44,4 +44,17 @@ Namespace My
             End Get
         End Property
     End Class
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.Shortcut_Virus_Remover_v1._0.My.MySettings
+            Get
+                Return Global.Shortcut_Virus_Remover_v1._0.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
