@@ -1,6 +1,7 @@
 Public Class Form1
     Dim count = 0
     Dim eval = 0
+    Dim prompts As New List(Of Process)
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         TextBox1.Focus()
     End Sub
@@ -24,9 +25,8 @@ Public Class Form1
     End Function
     Function display()
         If count = 1 Then
-            ' /k keeps each hidden prompt running after its command ends; cmdclose ends them
-            ' later.
-            Dim stri As String = "/k attrib -h -r -s /s /d " + Char.ToUpper(TextBox1.Text) + ":\*.*"
+            ' /c ends each hidden prompt when its command ends; cmdclose waits for them.
+            Dim stri As String = "/c attrib -h -r -s /s /d " + Char.ToUpper(TextBox1.Text) + ":\*.*"
             Try
                 Dim info As New ProcessStartInfo("cmd", stri)
                 info.UseShellExecute = True
@@ -35,7 +35,7 @@ Public Class Form1
                 ' True.
                 info.Verb = "runas"
                 info.WindowStyle = ProcessWindowStyle.Hidden
-                Process.Start(info)
+                prompts.Add(Process.Start(info))
                 Write()
             Catch ex As Exception
                 ' If the elevated start fails, for example when the UAC prompt is declined,
@@ -51,14 +51,14 @@ Public Class Form1
     Sub Write()
         Threading.Thread.Sleep(300)
         ' The output goes to test.txt, a relative path, and Read opens the same relative name.
-        Dim str As String = "/k attrib -h -r -s /s /d " + Char.ToUpper(TextBox1.Text) + ":\*.*" + " >test.txt"
+        Dim str As String = "/c attrib -h -r -s /s /d " + Char.ToUpper(TextBox1.Text) + ":\*.*" + " >test.txt"
         Try
             Dim info As New ProcessStartInfo("cmd", str)
             info.UseShellExecute = True
             info.WorkingDirectory = ""
             info.Verb = "runas"
             info.WindowStyle = ProcessWindowStyle.Hidden
-            Process.Start(info)
+            prompts.Add(Process.Start(info))
             ' Process.Start does not wait for cmd to finish, so these pauses give attrib time to
             ' write test.txt before Read opens it.
             Threading.Thread.Sleep(300)
@@ -68,8 +68,9 @@ Public Class Form1
     End Sub
     Sub Read()
         Threading.Thread.Sleep(500)
+        Dim sr As System.IO.StreamReader = Nothing
         Try
-            Dim sr As New System.IO.StreamReader("test.txt")
+            sr = New System.IO.StreamReader("test.txt")
 
             Dim s As New List(Of String)
             Do While Not sr.EndOfStream
@@ -100,7 +101,8 @@ Public Class Form1
             End If
         Catch Ex As Exception
             ' A missing or empty test.txt also lands here, because ReadLine(1) on an empty list
-            ' throws, so cleaning still runs.
+            ' throws, so cleaning still runs; an open reader is closed first.
+            If sr IsNot Nothing Then sr.Close()
             clean()
         End Try
     End Sub
@@ -114,40 +116,40 @@ Public Class Form1
     ''' not throw.
     ''' </summary>
     Sub clean()
-        Dim str As String = "/k del /S " + Char.ToUpper(TextBox1.Text) + ":\*.lnk"
+        Dim str As String = "/c del /S " + Char.ToUpper(TextBox1.Text) + ":\*.lnk"
         Try
             Dim info As New ProcessStartInfo("cmd", str)
             info.UseShellExecute = True
             info.WorkingDirectory = ""
             info.Verb = "runas"
             info.WindowStyle = ProcessWindowStyle.Hidden
-            Process.Start(info)
+            prompts.Add(Process.Start(info))
             remove()
         Catch ex As Exception
         End Try
     End Sub
     Sub remove()
-        Dim str As String = "/k del /S " + Char.ToUpper(TextBox1.Text) + ":\*.vbs"
+        Dim str As String = "/c del /S " + Char.ToUpper(TextBox1.Text) + ":\*.vbs"
         Try
             Dim info As New ProcessStartInfo("cmd", str)
             info.UseShellExecute = True
             info.WorkingDirectory = ""
             info.Verb = "runas"
             info.WindowStyle = ProcessWindowStyle.Hidden
-            Process.Start(info)
+            prompts.Add(Process.Start(info))
             kill()
         Catch ex As Exception
         End Try
     End Sub
     Sub kill()
-        Dim str As String = "/k del /S " + Char.ToUpper(TextBox1.Text) + ":\*.inf"
+        Dim str As String = "/c del /S " + Char.ToUpper(TextBox1.Text) + ":\*.inf"
         Try
             Dim info As New ProcessStartInfo("cmd", str)
             info.UseShellExecute = True
             info.WorkingDirectory = ""
             info.Verb = "runas"
             info.WindowStyle = ProcessWindowStyle.Hidden
-            Process.Start(info)
+            prompts.Add(Process.Start(info))
             ' This shows as soon as del is started, not when it finishes.
             MessageBox.Show("Virus Removed Succesfully", "Attention", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Dim opendrive As String = Char.ToUpper(TextBox1.Text) + ":\"
@@ -159,13 +161,12 @@ Public Class Form1
         End Try
     End Sub
     Sub cmdclose()
-        ' This ends every cmd.exe process, including the hidden /k prompts started above.
-        Dim info As New ProcessStartInfo("cmd", "/k Taskkill /IM cmd.exe /F ")
-        info.UseShellExecute = True
-        info.WorkingDirectory = ""
-        info.Verb = "runas"
-        info.WindowStyle = ProcessWindowStyle.Hidden
-        Process.Start(info)
+        ' The hidden /c prompts started above end with their commands; this waits for them and
+        ' ends no cmd.exe.
+        For Each prompt In prompts
+            prompt.WaitForExit()
+        Next
+        prompts.Clear()
     End Sub
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Code 8 is Backspace; 97-122 and 65-90 are a-z and A-Z.
