@@ -76,15 +76,7 @@ Public Class Form1
             Do While Not sr.EndOfStream
                 s.Add(sr.ReadLine())
             Loop
-            Dim idmya As String = ReadLine(1, s)
-
-            Dim idmy As New System.IO.StreamReader("test.txt")
-            Dim lists As New List(Of String)
-            Do While Not sr.EndOfStream
-                s.Add(sr.ReadLine())
-            Loop
             sr.Close()
-            idmy.Close()
             Dim line As String = ReadLine(1, s)
 
             ' Only the first line of attrib's output is checked; attrib prints "Path not found -
