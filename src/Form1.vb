@@ -170,8 +170,7 @@ Public Class Form1
         End If
     End Sub
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Dim opendrive As String = "http://www.dalnerio.example"
-        Process.Start(opendrive)
+        Process.Start("http://www.dalnerio.example")
     End Sub
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
 
