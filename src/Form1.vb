@@ -161,8 +161,8 @@ Public Class Form1
         prompts.Clear()
     End Sub
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        ' Code 8 is Backspace; 97-122 and 65-90 are a-z and A-Z.
-        If (Not (Asc(e.KeyChar) = 8)) Then
+        ' 97-122 and 65-90 are a-z and A-Z.
+        If (Not (e.KeyChar = ControlChars.Back)) Then
             If (Not ((Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122) Or (Asc(e.KeyChar) >= 65 And Asc(e.KeyChar) <= 90))) Then
                 e.KeyChar = ChrW(0)
                 e.Handled = True
