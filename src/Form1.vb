@@ -68,9 +68,8 @@ Public Class Form1
     End Sub
     Sub Read()
         Threading.Thread.Sleep(500)
-        Dim sr As System.IO.StreamReader = Nothing
         Try
-            sr = New System.IO.StreamReader("test.txt")
+            Dim sr As New System.IO.StreamReader("test.txt")
 
             Dim s As New List(Of String)
             Do While Not sr.EndOfStream
@@ -93,8 +92,7 @@ Public Class Form1
             End If
         Catch Ex As Exception
             ' A missing or empty test.txt also lands here, because ReadLine(1) on an empty list
-            ' throws, so cleaning still runs; an open reader is closed first.
-            If sr IsNot Nothing Then sr.Close()
+            ' throws, so cleaning still runs.
             clean()
         End Try
     End Sub
